@@ -46,6 +46,11 @@ Public Class Form1
         reader.Close()
         writer.Close()
     End Sub
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+        Dim serverThread As New System.Threading.Thread(AddressOf toServerSide) ' AcceptTcpClient and ReadLine block, so the server runs off the UI thread
+        serverThread.IsBackground = True ' closing the window ends the program even while the server waits
+        serverThread.Start()
+    End Sub
     Private Sub SetControlPropertyThreadSafe(ByVal control As Control, ByVal propertyName As String, ByVal propertyValue As String) ' sets control's property value in a different thread
         If control.InvokeRequired = True Then ' check if an invokation is needed, this is the case when the changes are made from a different thread
             Dim d As New Action(Of Control, String, String)(AddressOf SetControlPropertyThreadSafe)
