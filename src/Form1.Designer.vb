@@ -58,7 +58,6 @@ Partial Class Form1
 
     End Sub
 
-
     Friend WithEvents TextBox1 As TextBox
     Friend WithEvents Timer1 As Timer
     Friend WithEvents Button1 As Button
