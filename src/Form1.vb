@@ -24,6 +24,7 @@ Public Class Form1
         ' Called once per run, so a second client is never accepted and count always stays 1.
         client = server.AcceptTcpClient() ' accepts only the 1st client that tries to connect and uses this variable to it (used only to connect 1 client)
         networkStream = client.GetStream() ' create the pipeline, this is gonna be used as the communication pipe (stream) between the client and the server
+        Try
             reader = New StreamReader(networkStream) ' pass the network stream to the reader and writer - these objects are gonna be used for recieving-sending data
             writer = New StreamWriter(networkStream)
             writer.AutoFlush = True ' automatically sends buffer's data - dunno if needed
@@ -40,6 +41,8 @@ Public Class Form1
                 If message Is Nothing Then Exit While ' the client closed the connection
                 SetControlPropertyThreadSafe(TextBox1, "Text", "Last readed line is - " + message)
                 End While
+        Catch ex As IOException ' the client dropped the connection, so the session ends as when it closes
+        End Try
 
         server.Stop() ' disconnect clients, stop server (No more communication between client and server)
         networkStream.Close() ' close streams

@@ -25,7 +25,12 @@ Public Class Form1Tests
         Using form As New Server.Form1()
             form.Show()
             For Each name In {"Alice", "Bob"}
-                Greet(form, name).Close()
+                Dim client As TcpClient = Greet(form, name)
+                If name = "Alice" Then ' Alice drops the connection: her socket closes with a reset
+                    client.LingerState = New LingerOption(True, 0)
+                    client.Client.Close()
+                End If
+                client.Close()
                 WaitFor(AddressOf PortIsFree, "port 2055 freed after " & name)
             Next
         End Using
