@@ -60,7 +60,7 @@ Public Class Form1
             ' Invoke waits until the UI thread has applied the change before the worker continues.
             Me.Invoke(d, New Object() {control, propertyName, propertyValue}) ' invoke changes in the same thread (in the UI thread)
         Else
-            Dim propertyInfo As System.Reflection.PropertyInfo = control.[GetType]().GetProperty(propertyName) ' get the property that is about to be changed
+            Dim propertyInfo As System.Reflection.PropertyInfo = control.GetType().GetProperty(propertyName) ' get the property that is about to be changed
             ' propertyName must name a property of the control's type, and the string must be
             ' convertible to that property's type.
             propertyInfo.SetValue(control, Convert.ChangeType(propertyValue, propertyInfo.PropertyType), Nothing) ' change its value
